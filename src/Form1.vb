@@ -396,7 +396,7 @@ Public Class Form1
         Dim builder As New StringBuilder()
 
         builder.AppendFormat("Timeouts changed to RIT:0x{0:X}, RTTM:0x{1:X}, RTTC:0x{2:X}, WTTM:0x{3:X}, WTTC:0x{4:X}", _
-                                e.readIntervalTimeout, e.readTotalTimeoutMultiplier, e.readTotalTimeoutMultiplier, _
+                                e.readIntervalTimeout, e.readTotalTimeoutMultiplier, e.readTotalTimeoutConstant, _
                                 e.writeTotalTimeoutMultiplier, e.writeTotalTimeoutConstant)
         AddLog(builder.ToString())
     End Sub
