@@ -94,4 +94,185 @@ Public Class Form1Tests
         Assert.False(New PortClient("COM6", AppPath).Open())
         f.Close()
     End Sub
+
+    <Fact> Public Sub PairPassesDataBothWays()
+        Click("btnCreatePair")
+        Assert.Equal("Delete pair", Shown("btnCreatePair"))
+        Dim App6 As PortClient = OpenApp("COM6")
+        Dim App7 As PortClient = OpenApp("COM7")
+
+        App6.Write(Bytes("abc"))
+        Assert.Equal("abc", Encoding.ASCII.GetString(App7.Read()))
+        Assert.Contains("3 byte(s) read", Shown("EditLog"))
+        Assert.Equal("3", Shown("textRecv"))
+        App7.Write(Bytes("xy"))
+        Assert.Equal("xy", Encoding.ASCII.GetString(App6.Read()))
+        Assert.Equal("2", Shown("textSent"))
+
+        App6.Close()
+        App7.Close()
+        Click("btnCreatePair")
+        Assert.Contains("Delete pair COM6<->COM7", Shown("EditLog"))
+
+        Find(Of TextBox)("strPort2").Text = "COM6"
+        AnswerNextDialog("OK")
+        Click("btnCreatePair")
+        Assert.Equal("Cannot create pair", Said)
+        Assert.Equal("Create pair", Shown("btnCreatePair"))
+        Assert.False(New PortClient("COM6", AppPath).Open())
+        f.Close()
+    End Sub
+
+    <Fact> Public Sub ResetsBus()
+        Click("btnResetBus")
+        Assert.Contains("Reset bus", Shown("EditLog"))
+        f.Close()
+    End Sub
+
+    <Fact> Public Sub SendsFileInBlocks()
+        Dim Data(299) As Byte
+        For i As Integer = 0 To Data.Length - 1
+            Data(i) = CByte(i Mod 256)
+        Next
+        Dim Path As String = System.IO.Path.GetTempFileName()
+        File.WriteAllBytes(Path, Data)
+        Click("btnCreatePort")
+        Dim App As PortClient = OpenApp("COM6")
+
+        AnswerNextDialog("Open", Path)
+        Click("btnSendFile")
+        Assert.Equal(Data, App.Read())
+        Assert.Equal("300", Shown("textSent"))
+
+        App.Close()
+        f.Close()
+        File.Delete(Path)
+    End Sub
+
+    <Fact> Public Sub TerminalSendsTypedKey()
+        Click("btnCreatePort")
+        Dim App As PortClient = OpenApp("COM6")
+        ' The window procedure gets the typed character as WM_CHAR, as from the keyboard.
+        Dim Box As TextBox = Find(Of TextBox)("EditTerminal")
+        Dim Key As Message = Message.Create(Box.Handle, &H102, New IntPtr(AscW("k"c)), IntPtr.Zero)
+        GetType(TextBox).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Box, New Object() {Key})
+        Assert.Equal("k", Encoding.ASCII.GetString(App.Read()))
+        Assert.Contains("1 byte(s) sent k", Shown("EditLog"))
+        App.Close()
+        f.Close()
+    End Sub
+
+    <Fact> Public Sub ReceivesOnSinglePort()
+        Click("btnCreatePort")
+        Dim App As PortClient = OpenApp("COM6")
+        App.Write(Bytes("hello"))
+        Assert.Equal("hello", Shown("EditTerminal"))
+        Assert.Contains("5 byte(s) read", Shown("EditLog"))
+        Assert.Equal("5", Shown("textRecv"))
+        App.Close()
+        f.Close()
+    End Sub
+
+    <Fact> Public Sub DrivesModemLines()
+        Click("btnCreatePort")
+        Dim App As PortClient = OpenApp("COM6")
+        Click("btnCts")
+        Assert.False(App.CTS)
+        Assert.Equal("Set CTS ON", Shown("btnCts"))
+        Click("btnDsr")
+        Click("btnDcd")
+        Assert.False(App.DSR Or App.DCD)
+        Click("btnRi")
+        Assert.True(App.RING)
+        Assert.Contains("RING changed to ON", Shown("EditLog"))
+        Assert.Equal("Set RING OFF", Shown("btnRi"))
+        App.Close()
+        f.Close()
+    End Sub
+
+    <Fact> Public Sub LogsPortEvents()
+        Click("btnCreatePort")
+        Dim App As PortClient = OpenApp("COM6")
+        Assert.Contains("Virtual Serial Port COM6 opened", Shown("EditLog"))
+        Assert.Contains("Application: " & AppPath, Shown("EditLog"))
+
+        App.SetBaudRate(19200)
+        Assert.Contains("BaudRate changed to 19200", Shown("EditLog"))
+        Assert.Equal("Current port settings: 19200,N,8,1", Shown("lbSettings"))
+        App.SetLineControl(2, 1, 7)
+        Assert.Contains("Line control changed to StpBts:0x2, Prty:0x1, WrdLen:0x7", Shown("EditLog"))
+        App.SetHandflow(&H1, &H43, &H800, &H200)
+        Assert.Contains("Flow control changed to CHSh:0x1, FR:0x43, XOnL:0x800, XOffL:0x200", Shown("EditLog"))
+        Assert.Equal("Current port settings: 19200,O,7,2,X", Shown("lbSettings"))
+        App.SetSpecialChars(&H1A, &H3F, 0, &HD, &H11, &H13)
+        Assert.Contains("Special chars changed to EOF:0x1A, ERR:0x3F, BRK:0x0, EVNT:0xD, XON:0x11, XOFF:0x13", Shown("EditLog"))
+        App.SetTimeouts(1, 2, 3, 4, 5)
+        Assert.Contains("Timeouts changed to RIT:0x1, RTTM:0x2, RTTC:0x3, WTTM:0x4, WTTC:0x5", Shown("EditLog"))
+        App.SetDTR(True)
+        Assert.Contains("DTR changed to ON", Shown("EditLog"))
+        App.SetRTS(False)
+        Assert.Contains("RTS changed to OFF", Shown("EditLog"))
+        App.SetBreak(True)
+        Assert.Contains("Break is ON", Shown("EditLog"))
+
+        App.Close()
+        Assert.Contains("Virtual Serial Port COM6 closed", Shown("EditLog"))
+        f.Close()
+    End Sub
+
+    <Fact> Public Sub SetsSettingsFromText()
+        Click("btnCreatePort")
+        Dim App As PortClient = OpenApp("COM6")
+        For Each Settings As String In New String() {"19200,E,7,2,X", "9600,N,8,1", "4800,O,8,1,P"}
+            Find(Of TextBox)("tbSettings").Text = Settings
+            Click("btnSetSettings")
+            Assert.Equal("Current port settings: " & Settings, Shown("lbSettings"))
+        Next
+        Find(Of TextBox)("tbSettings").Text = ""
+        Click("btnSetSettings")
+        Assert.Equal("Current port settings: 4800,O,8,1,P", Shown("lbSettings"))
+        App.Close()
+        f.Close()
+    End Sub
+
+    <Fact> Public Sub KeepsAccessList()
+        Click("btnCreatePort")
+        Click("btnAddmask")
+        Find(Of TextBox)("tbMask").Text = "D:\*"
+        Find(Of ComboBox)("cmbAllow").SelectedIndex = 0
+        Click("btnAddmask")
+        Dim List As ListBox = Find(Of ListBox)("ListBox1")
+        Assert.Equal(New Object() {"C:\*.*(Allow)", "D:\*(Deny)"}, List.Items.Cast(Of Object)().ToArray())
+        Assert.False(New PortClient("COM6", "D:\Games\game.exe").Open())
+
+        List.SelectedIndex = -1
+        Click("btnDelMask")
+        Assert.Equal(2, List.Items.Count)
+        List.SelectedIndex = 1
+        Click("btnDelMask")
+        Assert.Equal(New Object() {"C:\*.*(Allow)"}, List.Items.Cast(Of Object)().ToArray())
+        OpenApp("COM6", "D:\Games\game.exe").Close()
+        f.Close()
+    End Sub
+
+    <Fact> Public Sub AsksBeforeClosingWhilePortIsOpen()
+        Click("btnCreatePort")
+        Dim App As PortClient = OpenApp("COM6")
+        AnswerNextDialog("No")
+        f.Close()
+        Assert.False(f.IsDisposed)
+        Assert.Equal("Delete port", Shown("btnCreatePort"))
+        AnswerNextDialog("Yes")
+        f.Close()
+        Assert.True(f.IsDisposed)
+        App.Close()
+
+        ' The port the closed window left is taken up again under its name.
+        Dim Again As New VBNetExample.Form1()
+        Again.Show()
+        CType(Again.Controls.Find("btnCreatePort", True)(0), Button).PerformClick()
+        Assert.Contains("Create port COM6", Again.Controls.Find("EditLog", True)(0).Text)
+        Again.Close()
+        Assert.False(New PortClient("COM6", AppPath).Open())
+    End Sub
 End Class
