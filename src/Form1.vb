@@ -250,7 +250,7 @@ Public Class Form1
         Dim SendLen As System.Int32
 
         SendLen = Convert.ToInt32(textLen.Text)
-        ' Seeding bytesRead with the block size makes the loop run at least once.
+        ' Seeding bytesRead with the block size makes the loop run at least once for a block size above 0.
         bytesRead = SendLen
 
         ' select file
@@ -261,8 +261,8 @@ Public Class Form1
                                             FileAccess.Read)
             ' The loop continues only while a full block was read and fully written. Example: a
             ' 300-byte file in 128-byte blocks sends 128, 128, 44 and stops. A 256-byte file ends
-            ' with a zero-length write.
-            While SendLen = bytesRead
+            ' with a zero-length write. A block length of 0 sends nothing.
+            While SendLen = bytesRead AndAlso SendLen > 0
                 ' read block from file
                 bytesRead = FileStream.Read(Buf, 0, bytesRead)
 

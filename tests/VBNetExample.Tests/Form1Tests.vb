@@ -134,7 +134,9 @@ Public Class Form1Tests
         For i As Integer = 0 To Data.Length - 1
             Data(i) = CByte(i Mod 256)
         Next
-        Dim Path As String = System.IO.Path.GetTempFileName()
+        ' Kept beside the tests, a folder that stays: Mono's file dialog opens in the last one, and
+        ' can hang making thumbnails of images there (as in the temp folder), or fail when it is gone.
+        Dim Path As String = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SendsFileInBlocks.bin")
         File.WriteAllBytes(Path, Data)
         Click("btnCreatePort")
         Dim App As PortClient = OpenApp("COM6")
@@ -142,6 +144,13 @@ Public Class Form1Tests
         AnswerNextDialog("Open", Path)
         Click("btnSendFile")
         Assert.Equal(Data, App.Read())
+        Assert.Equal("300", Shown("textSent"))
+
+        ' A block length of 0 sends nothing, and the window goes on.
+        Find(Of TextBox)("textLen").Text = "0"
+        AnswerNextDialog("Open", Path)
+        Click("btnSendFile")
+        Assert.Empty(App.Read())
         Assert.Equal("300", Shown("textSent"))
 
         App.Close()
