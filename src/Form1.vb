@@ -552,10 +552,10 @@ Public Class Form1
 
     ''' <summary>
     ''' Parses "baud,parity,databits,stop[,flow]", e.g. "19200,E,7,2,X". The first three commas are
-    ''' required.
+    ''' required; text with fewer changes nothing.
     ''' </summary>
     Private Sub btnSetSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetSettings.Click
-        If tbSettings.Text.Length = 0 Then
+        If UBound(Split(tbSettings.Text, ",")) < 3 Then
             Exit Sub
         End If
         Dim st, pos1, pos2

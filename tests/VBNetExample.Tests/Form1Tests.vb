@@ -237,9 +237,12 @@ Public Class Form1Tests
             Click("btnSetSettings")
             Assert.Equal("Current port settings: " & Settings, Shown("lbSettings"))
         Next
-        Find(Of TextBox)("tbSettings").Text = ""
-        Click("btnSetSettings")
-        Assert.Equal("Current port settings: 4800,O,8,1,P", Shown("lbSettings"))
+        ' Text with fewer than three commas changes nothing.
+        For Each Settings As String In New String() {"", "19200"}
+            Find(Of TextBox)("tbSettings").Text = Settings
+            Click("btnSetSettings")
+            Assert.Equal("Current port settings: 4800,O,8,1,P", Shown("lbSettings"))
+        Next
         App.Close()
         f.Close()
     End Sub
