@@ -250,7 +250,8 @@ Public Class Form1
         Dim SendLen As System.Int32
 
         SendLen = Convert.ToInt32(textLen.Text)
-        ' Seeding bytesRead with the block size makes the loop run at least once for a block size above 0.
+        ' Seeding bytesRead with the block size makes the loop run at least once when that size is
+        ' above 0.
         bytesRead = SendLen
 
         ' select file
