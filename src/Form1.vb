@@ -235,7 +235,7 @@ Public Class Form1
     ''' The button is disabled while any port exists.
     ''' </summary>
     Private Sub btnResetBus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetBus.Click
-        ' reset Aggregate eXtension bus
+        ' reset the bus of virtual serial ports
         If Not AxVSPortAx1.ResetBus Then
             AddLog("Unable to reset bus. Possibly one of the ports is created at the moment.")
         Else
