@@ -40,7 +40,7 @@ Public Class Form1
     ''' </summary>
     Private Sub AddLog(ByVal Str As String)
         ' add string to log
-        EditLog.AppendText(System.DateTime.Now.ToString("T") & " - " & Str & Chr(13) & Chr(10))
+        EditLog.AppendText(System.DateTime.Now.ToString("T") & " - " & Str & vbCrLf)
         ' scroll to last symbol
         EditLog.[Select](EditLog.TextLength, 0)
     End Sub
@@ -73,7 +73,7 @@ Public Class Form1
         ' Index 1 is "Allow". The selected index is passed to AppendAccessMask as the allow flag,
         ' so 0 means deny and 1 means allow.
         cmbAllow.SelectedIndex = 1
-        AddLog("Port1 activity log..." & Chr(13) & Chr(10))
+        AddLog("Port1 activity log..." & vbCrLf)
 
     End Sub
 
@@ -453,7 +453,7 @@ Public Class Form1
         If AxVSPortAx1.IsOpened Or AxVSPortAx2.IsOpened Then
             ' The prompt appears only when another application still has a port open. Answering No
             ' cancels the close.
-            If MessageBox.Show("Virtual Serial Port is still used by other application" & Chr(13) & Chr(10) & _
+            If MessageBox.Show("Virtual Serial Port is still used by other application" & vbCrLf & _
                                 "Do you want to exit anyway ?", "Warning", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = DialogResult.No Then
                 e.Cancel = True
                 Exit Sub
