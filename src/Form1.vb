@@ -49,13 +49,13 @@ Public Class Form1
     ''' Each byte becomes the char with the same code, so bytes above 127 show as Latin-1 characters
     ''' rather than decoded text. A Size of 0 appends nothing.
     ''' </summary>
-    Private Function AddLogData(ByVal Buf() As Byte, ByVal Size As Long) As Integer
+    Private Sub AddLogData(ByVal Buf() As Byte, ByVal Size As Long)
         Dim i As Integer
         ' add string to log
         For i = 0 To Size - 1
             EditTerminal.AppendText(Convert.ToChar(Buf(i)))
         Next
-    End Function
+    End Sub
 
 
     '**********************************************************************************
