@@ -117,7 +117,6 @@ Public Class Form1
         btnDelMask.Enabled = Not Enable
 
         ' port parameters
-        btnDelMask.Enabled = Not Enable
         lbSettings.Enabled = Not Enable
         Label26.Enabled = Not Enable
         textSent.Enabled = Not Enable
@@ -338,9 +337,8 @@ Public Class Form1
     End Sub
 
     Private Sub AxVSPortAx1_OnOpenClose(ByVal sender As System.Object, ByVal e As AxVSPortLib._IVSPortAxEvents_OnOpenCloseEvent) Handles AxVSPortAx1.OnOpenClose
-        Dim stmp = IIf(e.opened, "opened", "closed")
         AddLog("---------------------------------------")
-        AddLog("Virtual Serial Port " & strPort1.Text & " " & stmp)
+        AddLog("Virtual Serial Port " & strPort1.Text & " " & IIf(e.opened, "opened", "closed"))
         AddLog("---------------------------------------")
         ' write application path if port is opening
         ' if another application is connecting to the virtual port, it's 
